@@ -1,0 +1,4 @@
+Partial Class admin_useraccountpolicies_checkconflicts
+    Inherits System.Web.UI.Page
+
+End Class
