@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="CheckConflicts.aspx.vb" Inherits="admin_useraccountpolicies_checkconflicts" ViewStateEncryptionMode="Always" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CheckConflicts.aspx.vb" Inherits="admin_useraccountpolicies_checkconflicts" ViewStateEncryptionMode="Always" %>
 
 <!DOCTYPE html>
 
